@@ -281,7 +281,7 @@ Public Class frmDownload2
             Dim tmp_path As String
             Dim xtmp_path As String
             For i = 0 To UpdateCount - 1
-                tmp_path = MD5(CurDir() & "\" & errFilename(i))
+                tmp_path = FControl.MD5(CurDir() & "\" & errFilename(i))
                 If (errMD5code(i) = tmp_path) And (File.Exists(CurDir() & "\" & errFilename(i))) Then
                     'Nothing to do!
                 ElseIf errMD5code(i) = "-1" Then

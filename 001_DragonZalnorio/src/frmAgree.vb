@@ -1,0 +1,29 @@
+''' <summary>
+''' The last step before the game: Agree saves the chosen server into dragon.ini and starts the
+''' game client; Cancel or closing the window ends the program.
+''' </summary>
+Public Class frmAgree
+
+    Private Sub frmAgree_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Icon = My.Resources.DragonZalnorio
+    End Sub
+
+    Private Sub Form1_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
+        Application.Exit()
+    End Sub
+
+    Private Sub btnAgree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgree.Click
+        Dim ConfigPath As String = Application.StartupPath & FControl.DragonINI_Path
+        ' frmServer reads name back to preselect the server on the next start.
+        FControl.WriteINI("network", "name", frmServer.lstServer.Text, ConfigPath)
+        FControl.WriteINI("network", "ip", FControl.AgentIP, ConfigPath)
+        FControl.WriteLog(80, "啟動遊戲 " & frmServer.lstServer.Text & " " & FControl.AgentIP)
+        Process.Start(CurDir() & FControl.DragonZalnorioBIN)
+        Application.Exit()
+    End Sub
+
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Application.Exit()
+    End Sub
+
+End Class
