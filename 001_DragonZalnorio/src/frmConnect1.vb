@@ -74,6 +74,8 @@ Public Class frmConnect1
         FControl.WriteLog(90, "1012 - 準備讀取更新程式資料")
 
         System.Net.ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidateCertificate
+        ' [network] PatchServer in dragon.ini, when set, takes the place of every built-in address.
+        Dim PatchServer As String = FControl.ReadINI("network", "PatchServer", "", Application.StartupPath & FControl.DragonINI_Path)
 
         If frmDownload2.GetOSVersion = "WinXP" Then
             FControl.isSSL = False
@@ -82,6 +84,7 @@ Public Class frmConnect1
             FControl.isSSL = True
             FControl.HomePage_URL = "https://update2.patcher.example/"
         End If
+        If PatchServer <> "" Then FControl.HomePage_URL = PatchServer
 
         FControl.PatchSerID = 1
 
@@ -102,6 +105,7 @@ Public Class frmConnect1
                 FControl.isSSL = True
                 FControl.HomePage_URL = "https://update.patcher.example/"
             End If
+            If PatchServer <> "" Then FControl.HomePage_URL = PatchServer
             FControl.PatchSerID = 0
             If FControl.updDragonINI(False) = True Then
                 FControl.WriteLog(90, "1015 - 與 " & FControl.HomePage_URL & " 連接成功")
@@ -116,6 +120,7 @@ Public Class frmConnect1
                 If iss <> "" Then
                     FControl.isSSL = False
                     FControl.HomePage_URL = "http://203.0.113.20/~patcher/"
+                    If PatchServer <> "" Then FControl.HomePage_URL = PatchServer
                     If FControl.updDragonINI(False) = True Then
                         FControl.WriteLog(90, "1015 - 與 " & FControl.HomePage_URL & " 連接成功")
                         FControl.WriteLog(80, "1015C - 成功連接 Patcher Server (IP)")

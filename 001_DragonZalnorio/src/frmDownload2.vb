@@ -28,7 +28,7 @@ Public Class frmDownload2
 
     Private Shared Function IsInsideFolder(ByVal baseFolder As String, ByVal target As String) As Boolean
         Try
-            Dim root As String = Path.GetFullPath(baseFolder).TrimEnd("\"c) & "\"
+            Dim root As String = Path.GetFullPath(baseFolder).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
             Dim full As String = Path.GetFullPath(target)
             Return full.StartsWith(root, StringComparison.OrdinalIgnoreCase)
         Catch ex As Exception
@@ -502,6 +502,8 @@ Public Class frmDownload2
                     Case "2"
                         FTPSite = "http://203.0.113.39/~patchuser/_DRPatch/"
                 End Select
+                Dim PatchServer As String = ReadINI("network", "PatchServer", "", Application.StartupPath & DragonINI_Path)
+                If PatchServer <> "" Then FTPSite = PatchServer & "_DRPatch/"
 
                 cobDownloadList.Text = Replace(cobDownloadList.Text, "https://update.patchmirror.example/_DRPatch/", FTPSite, 1, -1, CompareMethod.Binary)
 
