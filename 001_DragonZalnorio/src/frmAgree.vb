@@ -8,8 +8,9 @@ Public Class frmAgree
         Me.Icon = My.Resources.DragonZalnorio
     End Sub
 
-    Private Sub Form1_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
-        Application.Exit()
+    Private Sub Form1_Unload(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
     Private Sub btnAgree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgree.Click

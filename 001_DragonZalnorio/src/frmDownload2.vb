@@ -254,7 +254,8 @@ Public Class frmDownload2
 
 #Region "Form_Unload"
     Private Sub Form1_Unload(sender As System.Object, e As System.EventArgs) Handles Me.FormClosing
-        Application.Exit()
+        ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
+        If CType(e, FormClosingEventArgs).CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 #End Region
 

@@ -46,7 +46,8 @@ Public Class frmMain
     ''' Closing this form ends the whole application.
     ''' </summary>
     Private Sub Form1_Unload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
-        Application.Exit()
+        ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
+        If CType(e, FormClosingEventArgs).CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
 

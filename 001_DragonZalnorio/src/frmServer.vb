@@ -143,7 +143,8 @@ Public Class frmServer
     End Function
 
     Private Sub Form1_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
-        Application.Exit()
+        ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
+        If CType(e, FormClosingEventArgs).CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
     Dim drag As Boolean
