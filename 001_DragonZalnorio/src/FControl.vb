@@ -649,8 +649,9 @@ AccessControlType.Deny))
             Try
                 Dim md5Provider As New System.Security.Cryptography.MD5CryptoServiceProvider
                 Dim fileStream As New System.IO.FileStream(strSource, System.IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read, 8192)
-                fileStream = New System.IO.FileStream(strSource, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read, 8192)
                 md5Provider.ComputeHash(fileStream)
+                ' Closed here, so that the update can replace the file that was hashed.
+                fileStream.Close()
                 Dim objFSO = CreateObject("Scripting.FileSystemObject")
                 Dim fileToCheckSum = objFSO.GetFile(strSource)
 

@@ -16,7 +16,7 @@ Public Class frmMain
     End Sub
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.DragonZalnorio
-        txtGenPath.Text = CurDir() & "\" & getNewFolder()
+        txtGenPath.Text = IO.Path.Combine(CurDir(), getNewFolder())
         ' This is the same folder btnGen scans, and the same Gen.txt it writes.
         txtGenDBPath.Text = CurDir() & "\" & getNewFolder() & "\Gen.txt"
 
@@ -36,7 +36,7 @@ Public Class frmMain
         For Each DirInf In dirs
             If FileDateAttr < DirInf.CreationTime Then
                 FileDateAttr = DirInf.CreationTime
-                StrName = DirInf.FullName.Replace(CurDir() & "\", "")
+                StrName = DirInf.Name
             End If
         Next DirInf
         Return StrName
@@ -105,7 +105,7 @@ Public Class frmMain
                         Dim Count = 0
 
                         For Each fi2 In aryFI
-                            Dim filePath As String = Dir.ToString & "\" & fi2.ToString
+                            Dim filePath As String = Dir.ToString & "\" & fi2.Name
                             ' Each output line is the path relative to txtGenPath, a "|", then the
                             ' hash, for example "\Object\0\a.spr|<hash>".
                             txtToWrite = txtToWrite & filePath.Replace(txtGenPath.Text, "") & "|" & FControl.md5(filePath) & vbCrLf
@@ -129,7 +129,7 @@ Public Class frmMain
                     aryFI = DI2.GetFiles()
                     Dim count = 0
                     For Each fi In aryFI
-                        Dim filePath As String = Dir.ToString & "\" & fi.ToString
+                        Dim filePath As String = Dir.ToString & "\" & fi.Name
                         ' This collapses a doubled separator that appears when Dir already ends
                         ' with one.
                         filePath = filePath.Replace("\\", "\")
