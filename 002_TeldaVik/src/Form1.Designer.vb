@@ -73,7 +73,7 @@ Partial Class Form1
         '
         Me.cobScreenSize.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cobScreenSize.FormattingEnabled = True
-        Me.cobScreenSize.Items.AddRange(New Object() {"800x600 (Default)", "1024x600", "1024x768", "1280x720", "1920x1080"})
+        Me.cobScreenSize.Items.AddRange(New Object() {"800x600 (Default)", "1024x600", "1024x768", "1280x720", "1920x1080", "2560x1600"})
         Me.cobScreenSize.Location = New System.Drawing.Point(130, 75)
         Me.cobScreenSize.Name = "cobScreenSize"
         Me.cobScreenSize.Size = New System.Drawing.Size(121, 21)
