@@ -6,7 +6,7 @@
 '   POST / with type=t                   -> the file <data>/index.t
 '   POST .../report.php                  -> the request is appended to <data>/report.log
 ' Doubled slashes and backslashes in a path are folded; a missing file answers 404.
-Module Program
+Public Module Program
 
     Sub Main(ByVal args As String())
         Dim port As Integer = Integer.Parse(args(0))
