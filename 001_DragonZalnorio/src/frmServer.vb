@@ -433,7 +433,7 @@ Public Class frmServer
 
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         If System.IO.File.Exists(CurDir() & "\TeldaVik.exe") Then
-            System.Diagnostics.Process.Start(CurDir() & "\TeldaVik.exe")
+            System.Diagnostics.Process.Start(IO.Path.Combine(CurDir(), "TeldaVik.exe"))
             Application.Exit()
         End If
     End Sub
