@@ -79,7 +79,10 @@ Public Module Helpers
         tests.Add(Sub()
                       Try
                           Application.DoEvents() ' takes the quit message of an earlier Application.Exit
-                          test()
+                          ' A message box that the test does not expect is closed too, so that it fails, not hangs.
+                          Using New MessageBoxes(DialogResult.OK, 2000)
+                              test()
+                          End Using
                       Catch ex As Exception
                           failure = ex
                       End Try
@@ -144,8 +147,9 @@ Public Class MessageBoxes
     Private ReadOnly answered As New HashSet(Of Form)
     Private WithEvents timer As New Timer With {.Interval = 50}
 
-    Public Sub New(Optional ByVal answer As DialogResult = DialogResult.OK)
+    Public Sub New(Optional ByVal answer As DialogResult = DialogResult.OK, Optional ByVal afterMilliseconds As Integer = 50)
         Me.answer = answer
+        timer.Interval = afterMilliseconds
         timer.Start()
     End Sub
 
