@@ -19,7 +19,7 @@ Public Class frmAgree
         FControl.WriteINI("network", "name", frmServer.lstServer.Text, ConfigPath)
         FControl.WriteINI("network", "ip", FControl.AgentIP, ConfigPath)
         FControl.WriteLog(80, "啟動遊戲 " & frmServer.lstServer.Text & " " & FControl.AgentIP)
-        Process.Start(CurDir() & FControl.DragonZalnorioBIN)
+        Process.Start(IO.Path.Combine(CurDir(), FControl.DragonZalnorioBIN.TrimStart("\"c)))
         Application.Exit()
     End Sub
 

@@ -3,9 +3,7 @@
 Module Program
 
     Sub Main(ByVal args As String())
-        ' Started as "folder\DragonZalnorio.bin", its path may hold a "\" that is no separator here.
-        Dim exe As String = Reflection.Assembly.GetEntryAssembly().Location.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
-        Dim log As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(exe), "GameStarted.txt")
+        Dim log As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "GameStarted.txt")
         System.IO.File.AppendAllText(log, Now() & " : started " & String.Join(" ", args) & vbNewLine)
     End Sub
 
