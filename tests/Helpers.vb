@@ -52,9 +52,6 @@ Public Module Helpers
         ChDir(TestDir)
         IO.File.WriteAllText(IniPath, "[network]" & vbLf & String.Join(vbLf, iniLines) & vbLf)
         StartPatchServer()
-        ' The programs leave some responses open; in one long test process they would use up the
-        ' connections a program gets to one server.
-        Net.ServicePointManager.FindServicePoint(New Uri(Server)).ConnectionLimit = 1000
     End Sub
 
     ''' <summary>

@@ -104,6 +104,15 @@ Public Class LauncherTests
                 PressEnter(screen.txtPasswd)
             End Using
             Assert.Equal({"Server One", "Server Two", "VIP Server"}, screen.lstServer.Items.Cast(Of String)())
+
+            ' The VIP server leads on like the others: its routes, the update check, its notice.
+            screen.lstServer.SelectedIndex = 2
+            PressEnter(screen.lstServer)
+            Assert.Equal({"Route - VIP-A", "Route - VIP-B", "Route - VIP-C"}, screen.lstHost.Items.Cast(Of String)())
+            screen.lstHost.SelectedIndex = 0
+            Assert.True(WaitFor(Function() Find(Of frmDownload2)() IsNot Nothing), "download window")
+            Assert.Equal("DRPatch2/3", FControl.Patch_Path)
+            Assert.Equal("伺服器 3 公告", Find(Of frmDownload2)().lstNotice.Items(0))
         End Sub)
     End Sub
 
@@ -147,6 +156,27 @@ Public Class LauncherTests
             ChDir(game)
             Raise(screen.PictureBox1, "OnClick")
             Assert.True(WaitFor(Function() IO.File.Exists(IO.Path.Combine(game, "GameStarted.txt"))))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ServerScreen_RouteOfAServerWithNothingToUpdate_LeadsToTheStartWithThatRouteName()
+        OnUiThread(Sub()
+            Reset("AreaID=2", "PatchServer=" & Server)
+            Dim screen As frmServer = OpenServerScreen()
+            Dim game As String = NewFolder()
+            For Each name As String In {"Data/item.dat", "Map/town.map", "Sound/bell.wav"}
+                IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.Combine(game, name)))
+                IO.File.Copy(IO.Path.Combine(TestDir, "data", "_DRPatch", name), IO.Path.Combine(game, name))
+            Next
+            ChDir(game)
+            screen.lstServer.SelectedIndex = 1
+            screen.lstHost.SelectedIndex = 0
+
+            Assert.True(WaitFor(Function() Find(Of frmDownload2)() IsNot Nothing), "download window")
+            Assert.Equal(0, FControl.counts)
+            Assert.Equal("DRPatch2/2", FControl.Patch_Path)
+            Assert.Equal("目前選擇線路: Two-A", Find(Of frmDownload2)().lblStatus1.Text)
         End Sub)
     End Sub
 

@@ -96,11 +96,38 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub GetHostIDAndGetPatcherServerIP_AskPatchServer_RefuseAWrongAnswer_AndGive0WithNoServer()
+        OnUiThread(Sub()
+            Reset("PatchServer=" & Server)
+            Dim connect As New frmConnect1()
+            Assert.Equal(3, connect.getHostID())
+            Assert.Equal("127.0.0.1", connect.getPatcherServerIP())
+
+            Dim wrong As String = NewFolder()
+            IO.File.WriteAllText(IO.Path.Combine(wrong, "index.show"), "many")
+            IO.File.WriteAllText(IO.Path.Combine(wrong, "index.patcher_server"), "1.2.3")
+            Dim serve As New Threading.Thread(Sub() PatchServer.Program.Serve(Port + 1, wrong)) With {.IsBackground = True}
+            serve.Start()
+            Threading.Thread.Sleep(300)
+            Reset("PatchServer=http://127.0.0.1:" & (Port + 1) & "/")
+            Assert.Equal(2, connect.getHostID())
+            Assert.Equal("", connect.getPatcherServerIP())
+
+            Reset("PatchServer=" & NoServer)
+            Assert.Equal(0, connect.getHostID())
+            Assert.Equal(0, connect.getPatcherServerIP())
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CSysXML_ReadsElements_AndSavesAChangedOneToXmlFile()
         StartPatchServer()
         Dim xml As New CSysXML(Server & "DRPatch2/check.php?TYPE=adSite")
         Assert.Equal("120", xml.GetElement("STATUS", "posx"))
         Assert.Equal("$", xml.GetElement("STATUS", "missing"))
+        For i As Integer = 1 To 5 ' each read gives its connection back
+            Assert.Equal("300", New CSysXML(Server & "DRPatch2/check.php?TYPE=adSite").GetElement("STATUS", "posy"))
+        Next
         Assert.Equal("$", New CSysXML(NoServer & "DRPatch2/check.php?TYPE=adSite").GetElement("STATUS", "posx"))
         Assert.False(xml.SaveElement("STATUS", "posx", "130"))
         xml.XmlFile = IO.Path.Combine(NewFolder(), "ad.xml")

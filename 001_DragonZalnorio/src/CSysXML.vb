@@ -29,6 +29,7 @@ Public Class CSysXML
 
                 Dim reader As StreamReader = New StreamReader(WebResponse.GetResponseStream)
                 Dim s As String = reader.ReadToEnd()
+                reader.Close()
                 mXmlDoc.LoadXml(s)
             End If
         Catch ex As System.Net.WebException

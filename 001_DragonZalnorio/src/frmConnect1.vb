@@ -143,7 +143,9 @@ Public Class frmConnect1
 
     Public Function getHostID()
         Dim PostData As Byte()
-        Const HttpFormURL As String = "http://portal.example/"
+        Dim HttpFormURL As String = "http://portal.example/"
+        Dim PatchServer As String = FControl.ReadINI("network", "PatchServer", "", Application.StartupPath & FControl.DragonINI_Path)
+        If PatchServer <> "" Then HttpFormURL = PatchServer
         Dim FormInputPOST As String = "type=show"
 
         Dim cookieJar As New System.Net.CookieContainer
@@ -173,6 +175,7 @@ Public Class frmConnect1
             cookieJar.Add(response.Cookies)
             Dim sr As New System.IO.StreamReader(response.GetResponseStream)
             Dim tmp As String = sr.ReadToEnd()
+            sr.Close()
 
             Dim tmp2 As Integer
             If Not Int32.TryParse(tmp, tmp2) Then
@@ -191,7 +194,9 @@ Public Class frmConnect1
 
     Public Function getPatcherServerIP()
         Dim PostData As Byte()
-        Const HttpFormURL As String = "http://203.0.113.30/~launcher/"
+        Dim HttpFormURL As String = "http://203.0.113.30/~launcher/"
+        Dim PatchServer As String = FControl.ReadINI("network", "PatchServer", "", Application.StartupPath & FControl.DragonINI_Path)
+        If PatchServer <> "" Then HttpFormURL = PatchServer
         Dim FormInputPOST As String = "type=patcher_server"
 
         Dim cookieJar As New System.Net.CookieContainer
@@ -221,6 +226,7 @@ Public Class frmConnect1
             cookieJar.Add(response.Cookies)
             Dim sr As New System.IO.StreamReader(response.GetResponseStream)
             Dim tmp As String = sr.ReadToEnd()
+            sr.Close()
             If tmp.Length >= 7 And tmp.Length <= 15 Then
                 Return tmp
             Else

@@ -325,6 +325,7 @@ Public Class frmConnect2
             ' 獲取回應資料 
             Dim reader As New StreamReader(oResp.GetResponseStream)
             Dim result As String = reader.ReadToEnd
+            reader.Close()
         Catch ex As Exception
 
         End Try
@@ -377,6 +378,7 @@ Public Class frmConnect2
             ' 獲取回應資料 
             Dim reader As New StreamReader(oResp.GetResponseStream)
             Dim result As String = reader.ReadToEnd
+            reader.Close()
         Catch ex As Exception
 
         End Try

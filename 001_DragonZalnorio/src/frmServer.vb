@@ -306,9 +306,8 @@ Public Class frmServer
         End If
         FControl.AgentIP = FControl.multiServerHost(FControl.ServerSelect)(lstHost.SelectedIndex)
 
-        FControl.ServerSelect = FControl.serverindex(lstServer.SelectedIndex)
         FControl.WriteLog(90, "lstHost_SelectedIndexChanged AgentIP :" + FControl.AgentIP)
-        FControl.Patch_Path = FControl.Patch_Path & "/" & FControl.ServerSelect
+        FControl.Patch_Path = FControl.Patch_Path & "/" & FControl.serverindex(FControl.ServerSelect)
 
         If FControl.SlimEXEC = 1 Then
             frmAgree.Show()
@@ -500,6 +499,7 @@ Public Class frmServer
 
             Dim myReadStream As New IO.StreamReader(myHttpWebResponse.GetResponseStream())
             Dim myReadData As String = myReadStream.ReadToEnd()
+            myReadStream.Close()
 
             Return (myReadData)
         Catch ex As Exception
