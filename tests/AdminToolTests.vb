@@ -8,6 +8,12 @@ Public Class AdminToolTests
     Public Sub AdminTool_HashesAFileWritesGenTxtReadsItBackAndVerifiesTheFolder()
         OnUiThread(Sub()
             Reset("AreaID=2")
+            ChDir(NewFolder()) ' a game folder with no subfolders: the tool works on the folder itself
+            Dim plain As New frmMain()
+            plain.Show()
+            Assert.Equal(CurDir(), plain.txtGenPath.Text)
+            plain.Dispose()
+
             Dim root As String = NewFolder()
             Dim client As String = IO.Path.Combine(root, "client")
             For Each file As String In {"Data/a.dat", "Data/b.dat", "Map/m.map"}

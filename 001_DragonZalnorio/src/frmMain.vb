@@ -16,7 +16,7 @@ Public Class frmMain
     End Sub
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.DragonZalnorio
-        txtGenPath.Text = IO.Path.Combine(CurDir(), getNewFolder())
+        txtGenPath.Text = IO.Path.Combine(CurDir(), If(getNewFolder(), ""))
         ' This is the same folder btnGen scans, and the same Gen.txt it writes.
         txtGenDBPath.Text = CurDir() & "\" & getNewFolder() & "\Gen.txt"
 
