@@ -49,4 +49,29 @@ Public Class AdminToolTests
         End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Gen_SkipsCustomerService_ReadsObjects0And2To7_AndHashesTheRootForCharacterAndLog()
+        OnUiThread(Sub()
+            Reset("AreaID=2")
+            Dim root As String = NewFolder()
+            Dim client As String = IO.Path.Combine(root, "client")
+            Dim files As New List(Of String) From {"CustomerService/c.txt", "Log/l.txt", "Data/d.dat", "Object/top.dat", "root.txt"}
+            files.AddRange({0, 2, 3, 4, 5, 6, 7}.Select(Function(n) "Object/" & n & "/o" & n & ".spr"))
+            For Each file As String In files
+                IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.Combine(client, file)))
+                IO.File.WriteAllText(IO.Path.Combine(client, file), "content of " & file)
+            Next
+            IO.Directory.CreateDirectory(IO.Path.Combine(client, "Character"))
+            ChDir(root)
+            Dim admin As New frmMain()
+            admin.Show()
+            admin.btnGen.PerformClick()
+
+            Dim listed As String() = IO.File.ReadAllLines(IO.Path.Combine(client, "Gen.txt")).Select(Function(line) line.Split("|"c)(0).Replace("/"c, "\"c)).OrderBy(Function(name) name, StringComparer.Ordinal).ToArray()
+            Assert.Equal({"\Data\d.dat", "\Object\0\o0.spr", "\Object\2\o2.spr", "\Object\3\o3.spr", "\Object\4\o4.spr", "\Object\5\o5.spr",
+                          "\Object\6\o6.spr", "\Object\7\o7.spr", "\root.txt", "\root.txt"}, listed)
+            Assert.Contains("\.......共 1 個", admin.lstGenResult.Items.Cast(Of String)())
+        End Sub)
+    End Sub
+
 End Class

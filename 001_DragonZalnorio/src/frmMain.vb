@@ -83,7 +83,7 @@ Public Class frmMain
         ' one.
         System.IO.File.Delete(txtGenPath.Text & "\Gen.txt")
         For Each DI In aryDI
-            Path = DI.FullName.Replace(txtGenPath.Text, "")
+            Path = DI.FullName.Replace(txtGenPath.Text, "").Replace(IO.Path.DirectorySeparatorChar, "\"c)
             If Not (Path = "\CustomerService") And Not (Path = "\MyScreenshot") Then
                 Dim Dir As String = DI.FullName
                 Dim fi2 As IO.FileInfo
@@ -123,7 +123,7 @@ Public Class frmMain
                     ' The Log entry is redirected to the root folder and labelled "\".
                     If Path = "\Log" Then
                         Path = "\"
-                        Dir = Dir.Replace("\Log", "")
+                        Dir = Dir.Replace(IO.Path.DirectorySeparatorChar & "Log", "")
                     End If
                     DI2 = New DirectoryInfo(Dir)
                     aryFI = DI2.GetFiles()
