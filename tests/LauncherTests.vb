@@ -259,6 +259,36 @@ Public Class LauncherTests
     End Sub
 
     <Fact>
+    Public Sub Download_OfANewerLauncher_KeepsTheOldAsBak_AndRestartsTheNewOneFromTheGameFolder()
+        OnUiThread(Sub()
+            Reset("AreaID=2", "PatchServer=" & Server)
+            Dim game As String = NewFolder()
+            IO.File.WriteAllText(IO.Path.Combine(game, "DragonZalnorio.exe"), "older launcher")
+            ChDir(game)
+            FControl.Patch_Path = "DRPatch2/1"
+            ' The newer launcher: a copy of the game stand-in, which records in its own folder that it was started.
+            Dim served As String = IO.Path.Combine(TestDir, "data", "_DRPatch", "DragonZalnorio.exe")
+            IO.File.Copy(IO.Path.Combine(TestDir, "DragonZalnorio.bin"), served, True)
+            FControl.errFilename.Add("\DragonZalnorio.exe")
+            FControl.errMD5code.Add(ListHash(served))
+            FControl.counts = 1
+            Dim download As New frmDownload2()
+            download.Show()
+            Raise(download.btnDownload, "OnClick")
+            Assert.True(WaitFor(Function() FControl.counts = 0), "download")
+            Assert.Equal(ListHash(served), ListHash(IO.Path.Combine(game, "DragonZalnorio.exe")))
+            IO.File.Delete(served)
+            Assert.Equal("older launcher", IO.File.ReadAllText(IO.Path.Combine(game, "DragonZalnorio.exe.bak")))
+
+            Using boxes As New MessageBoxes()
+                Raise(download.btnDownload, "OnClick")
+                Assert.True(boxes.Saw("請重新執行遊戲"))
+            End Using
+            Assert.True(WaitFor(Function() IO.File.Exists(IO.Path.Combine(game, "GameStarted.txt"))), "new launcher started")
+        End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Start_WithADownloadedFileThatDiffersFromTheList_IsRefused()
         OnUiThread(Sub()
             Reset("AreaID=2", "PatchServer=" & Server)

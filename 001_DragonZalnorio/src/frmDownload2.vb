@@ -306,7 +306,7 @@ Public Class frmDownload2
                 If File.Exists(CurDir() & "\DragonZalnorio.exe") Then
 
                     MessageBox.Show("遊戲更新程式版本升級了! 請重新執行遊戲!" & vbCrLf & "The core is updated, It must restart now!", "DragonZalnorio Online", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Shell(CurDir() & "\DragonZalnorio.exe")
+                    Shell(IO.Path.Combine(CurDir(), "DragonZalnorio.exe"))
                 Else
                     MsgBox(" 系統發生異常, 請手動重新安裝登入器更新檔. " & vbCrLf & "Please download the update pack to insatll.", MsgBoxStyle.OkOnly, "DragonZalnorio Online")
                     xtmp_path = ReadINI("network", "HomePage", "", tmp)
@@ -524,7 +524,7 @@ Public Class frmDownload2
                 If (UpdMe = 1) Then
                     If File.Exists(CurDir() & "\DragonZalnorio.exe") Then
                         MessageBox.Show("遊戲更新程式版本升級了! 請重新執行遊戲! " & vbCrLf & "The pathcer has updated, it must restart now.", "DragonZalnorio Online", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        Shell(CurDir() & "\DragonZalnorio.exe")
+                        Shell(IO.Path.Combine(CurDir(), "DragonZalnorio.exe"))
                     Else
                         MsgBox(" 系統發生異常, 請手動重新安裝登入器更新檔. ", MsgBoxStyle.OkOnly, "DragonZalnorio Online")
                     End If
