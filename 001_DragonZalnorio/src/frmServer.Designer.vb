@@ -144,7 +144,7 @@ Partial Class frmServer
         Me.lstHost.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.lstHost.Cursor = System.Windows.Forms.Cursors.Hand
         Me.lstHost.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(136, Byte))
-        Me.lstHost.ForeColor = System.Drawing.Color.Transparent
+        Me.lstHost.ForeColor = System.Drawing.Color.White
         Me.lstHost.FormattingEnabled = True
         Me.lstHost.ItemHeight = 18
         Me.lstHost.Location = New System.Drawing.Point(10, 33)
