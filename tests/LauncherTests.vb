@@ -292,21 +292,31 @@ Public Class LauncherTests
     Public Sub Start_WithADownloadedFileThatDiffersFromTheList_IsRefused()
         OnUiThread(Sub()
             Reset("AreaID=2", "PatchServer=" & Server)
-            GameFolder()
+            Dim game As String = GameFolder()
             FControl.Patch_Path = "DRPatch2/1"
-            FControl.errFilename.Add("\Map\town.map")
-            FControl.errMD5code.Add(ListHash(IO.Path.Combine(TestDir, "data", "_DRPatch", "Map", "town.map")))
-            FControl.counts = 1
+            For Each name As String In {"\Map\town.map", "\Sound\bell.wav"}
+                FControl.errFilename.Add(name)
+                FControl.errMD5code.Add(ListHash(IO.Path.Combine(TestDir, "data", "_DRPatch" & name.Replace("\", IO.Path.DirectorySeparatorChar))))
+            Next
+            FControl.counts = 2
             Dim download As New frmDownload2()
             download.Show()
-            FControl.counts = 0 ' as after a download that did not bring the listed file
+            Raise(download.btnDownload, "OnClick")
+            Assert.True(WaitFor(Function() FControl.counts = 0), "download")
+            Dim town As String = IO.Path.Combine(game, "Map", "town.map")
+            IO.File.WriteAllText(town, "broken") ' the first file no longer matches the list
             Using boxes As New MessageBoxes()
                 Raise(download.btnDownload, "OnClick")
                 Assert.True(boxes.Saw("檔案更新無法完成"))
             End Using
-            Assert.Equal(1, FControl.counts)
+            Assert.Equal(2, FControl.counts)
             Assert.Null(Find(Of frmAgree)())
             Assert.Equal("", FControl.ReadINI("network", "ScreenSize", "", IniPath))
+
+            ' The retry fetches every queued file again, the broken first one included.
+            Raise(download.btnDownload, "OnClick")
+            Assert.True(WaitFor(Function() FControl.counts = 0), "retry")
+            Assert.Equal(ListHash(IO.Path.Combine(TestDir, "data", "_DRPatch", "Map", "town.map")), ListHash(town))
         End Sub)
     End Sub
 

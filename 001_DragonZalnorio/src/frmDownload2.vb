@@ -290,6 +290,7 @@ Public Class frmDownload2
                 Else
                     MsgBox("檔案更新無法完成 " & vbCrLf & "File update is not success!", MsgBoxStyle.OkOnly, "DragonZalnorio Online")
                     counts = UpdateCount
+                    cobDownloadList.SelectedIndex = 1
                     cobScreenSize.Visible = False
                     cobFileServer.Visible = True
                     cobFileServer.Enabled = True
