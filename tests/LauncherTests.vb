@@ -199,6 +199,9 @@ Public Class LauncherTests
             Reset("AreaID=2", "PatchServer=" & Server)
             GameFolder()
             FControl.Patch_Path = "DRPatch2/1"
+            ' What an attempt that failed on a later bad line leaves: the list's first line, parsed.
+            FControl.cfilename.Add("\Data\item.dat")
+            FControl.cMD5code.Add("FE82457914FE95E8227064236DDC1B")
             Dim check As New frmConnect2()
             check.Show()
             Assert.True(WaitFor(Function() Find(Of frmDownload2)() IsNot Nothing), "download window")

@@ -434,6 +434,11 @@ Public Class frmConnect2
 
                 Dim mLine As String
                 mLine = responseFromServer
+
+                ' Cleared on every attempt so a retry does not keep entries from a failed parse.
+                cfilename.Clear()
+                cMD5code.Clear()
+
                 ' Every line, including the last, must contain "|". Otherwise IndexOf returns -1,
                 ' Substring throws, and the whole attempt counts as failed.
                 Dim rArr() As String = Split(mLine, vbNewLine)
