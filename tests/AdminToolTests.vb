@@ -46,6 +46,15 @@ Public Class AdminToolTests
             End Using
             Assert.Contains("m.map失敗", admin.TextBox2.Text)
             Assert.DoesNotContain(".dat", admin.TextBox2.Text)
+
+            ' A list made and read again holds the changed file, and the check reads that list alone.
+            admin.TextBox2.Text = ""
+            admin.btnGen.PerformClick()
+            Using New MessageBoxes()
+                admin.Button4.PerformClick()
+                admin.Button1.PerformClick()
+            End Using
+            Assert.Equal("", admin.TextBox2.Text)
         End Sub)
     End Sub
 

@@ -165,9 +165,10 @@ Public Class frmMain
         Dim f As Integer
         Dim tStart As DateTime = DateTime.Now
         Dim filestr() As String = System.IO.File.ReadAllLines(txtGenDBPath.Text)
-        ' The count is reset here, but the name and hash lists are only appended to, so the check
-        ' reads the first m entries of them.
+        ' The count and the name and hash lists are reset, so the check reads this list alone.
         FControl.m = 0
+        FControl.cfilename.Clear()
+        FControl.cMD5code.Clear()
         For Each line As String In filestr
             f = line.IndexOf("|")
             Dim file As String = line.Substring(0, f)
