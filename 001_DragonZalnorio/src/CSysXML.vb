@@ -32,6 +32,7 @@ Public Class CSysXML
                 reader.Close()
                 mXmlDoc.LoadXml(s)
             End If
+            WebResponse.Close()
         Catch ex As System.Net.WebException
             If ex.Status = WebExceptionStatus.Timeout Then
 

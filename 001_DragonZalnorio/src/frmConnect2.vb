@@ -190,6 +190,7 @@ Public Class frmConnect2
                         counts = counts + 1
                     End If
                 End While
+                fileReader.Close()
             End If
 
             Dim chkEndTime As DateTime = DateTime.Now()

@@ -137,6 +137,7 @@ Public Class frmServer
         p.StartInfo.CreateNoWindow = True
         p.Start()
         p.StandardInput.WriteLine(Command)
+        p.StandardInput.Close()
         Dim output As String = p.StandardOutput.ReadToEnd()
         p.Close()
         Return output
