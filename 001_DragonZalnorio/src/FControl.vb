@@ -389,6 +389,7 @@ Public Class FControl
             serverhostcount.Clear()
             serverindex.Clear()
             serverRegPage.Clear()
+            lstHost.Clear()
 
             WriteLog(90, "1014 - Process XML")
             ' SERn maps to index n-1 in every list. For example, count="2" fills servername(0) and
@@ -455,8 +456,6 @@ Public Class FControl
                 Host09 = objSysXML.GetElement("SER" & i, "HOST9")
                 Host10 = objSysXML.GetElement("SER" & i, "HOST10")
 
-                ' This method never clears lstHost, so it gains ten entries per server on every
-                ' call.
                 lstHost.Add(Host01)
                 lstHost.Add(Host02)
                 lstHost.Add(Host03)
@@ -520,7 +519,7 @@ AccessControlType.Deny))
     '=====================================================================
     Public Shared Function SaveTextToFile(ByVal strData As String,
                                           ByVal FullPath As String,
-                 Optional ByVal ErrInfo As String = "") As Boolean
+                 Optional ByRef ErrInfo As String = "") As Boolean
 
         Dim bAns As Boolean = False
         Dim objReader As StreamWriter
@@ -637,6 +636,7 @@ AccessControlType.Deny))
             End If
 
         Catch ex As Exception
+            If fs IsNot Nothing Then fs.Close()
             WriteLog(0, "檢查失敗, 請重新再嘗試。 (3015)")
             Application.Exit()
         End Try

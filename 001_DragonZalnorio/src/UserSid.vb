@@ -70,6 +70,7 @@ Public Class UserSid
 
             ' If conversion fails, the initial empty strSid is returned instead of "ERROR".
             result = ConvertSidToStringSid(tokenUsers.User.Sid, strSid)
+            Marshal.FreeHGlobal(ptrInfo)
 
             Return strSid
         Catch ex As Exception

@@ -62,6 +62,7 @@ Public Class frmConnect2
                    & "Too many file is missing, Please re-install the Client.")
             WriteLog(0, "遊戲更新失敗, 由於遺失的檔案太多, 請重新安裝遊戲主程式.")
             Application.Exit()
+            Exit Sub
         End If
 
         frmDownload2.Show()
@@ -290,7 +291,7 @@ Public Class frmConnect2
             Next
 
             Dim PostString As String
-            PostString = "POST=" & LstStr & "&MySID=" & m_MySID
+            PostString = "POST=" & WebUtility.UrlEncode(LstStr) & "&MySID=" & m_MySID
 
             '初始化設置
             Dim myCookies As New CookieContainer()

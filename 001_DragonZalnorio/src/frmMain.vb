@@ -3,10 +3,10 @@ Imports System.IO
 Public Class frmMain
     Private Sub txtFilePath_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtFilePath.MouseClick
         Try
-            ' The dialog result is ignored. On cancel, FileName keeps its previous value, which
-            ' starts as "OpenFileDialog1".
-            OpenFileDialog1.ShowDialog()
-            txtFilePath.Text = OpenFileDialog1.FileName
+            ' Only a chosen file is taken: on cancel, FileName keeps its previous value.
+            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+                txtFilePath.Text = OpenFileDialog1.FileName
+            End If
         Catch ex As Exception
 
         End Try

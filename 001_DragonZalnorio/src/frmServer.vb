@@ -372,6 +372,7 @@ Public Class frmServer
                             If FControl.updDragonINI(True) = False Then
                                 MessageBox.Show("無法讀取系統設定, 請重新安裝或與技術人員聯絡.", "DragonZalnorio Online", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 Application.Exit()
+                                Return
                             End If
 
                             If System.IO.File.Exists(ConfigPath) Then

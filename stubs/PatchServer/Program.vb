@@ -4,7 +4,7 @@
 '   GET  <path>                          -> the file <data>/<path>
 '   GET  <name>.php?TYPE=t[&ENABLE=e]    -> the file <data>/<name>.t[.e]
 '   POST / with type=t                   -> the file <data>/index.t
-'   POST .../report.php                  -> the request is appended to <data>/report.log
+'   POST .../report.php                  -> the request, its form text decoded, is appended to <data>/report.log
 ' Doubled slashes and backslashes in a path are folded; a missing file answers 404.
 Public Module Program
 
@@ -39,7 +39,7 @@ Public Module Program
         Console.WriteLine(request.HttpMethod & " /" & path & " " & query)
 
         If path.EndsWith("report.php") Then
-            System.IO.File.AppendAllText(System.IO.Path.Combine(data, "report.log"), Now() & " " & path & "?" & query & vbNewLine & body & vbNewLine)
+            System.IO.File.AppendAllText(System.IO.Path.Combine(data, "report.log"), Now() & " " & path & "?" & query & vbNewLine & System.Net.WebUtility.UrlDecode(body) & vbNewLine)
             Send(context, 200, System.Text.Encoding.UTF8.GetBytes("OK"))
             Return
         End If
