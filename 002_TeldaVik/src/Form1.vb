@@ -105,9 +105,12 @@ Public Class Form1
             ' the Catch and returns -1.
             sSMPath = sLMPath.OpenSubKey("Direct3D\Drivers")
             eSoftware = sSMPath.GetValue("SoftwareOnly", -1)
+            sSMPath.Close()
 
             sSMPath = sLMPath.OpenSubKey("DirectDraw")
             eDirect = sSMPath.GetValue("EmulationOnly", -1)
+            sSMPath.Close()
+            sLMPath.Close()
 
             ' Returns the shared value when both entries agree, otherwise 1. Worked values:
             ' SoftwareOnly 0 and EmulationOnly 0 give 0; 0 and 1 give 1; both entries missing give
