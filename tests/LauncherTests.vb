@@ -181,6 +181,19 @@ Public Class LauncherTests
     End Sub
 
     ' A game folder with one file up to date, one changed and one missing, and LogFail.txt lines.
+    ' Queues the served town.map and bell.wav with their list hashes, as the update check does, and shows the download window.
+    Private Function ShowDownloadOfTwoServedFiles() As frmDownload2
+        FControl.Patch_Path = "DRPatch2/1"
+        For Each name As String In {"\Map\town.map", "\Sound\bell.wav"}
+            FControl.errFilename.Add(name)
+            FControl.errMD5code.Add(ListHash(IO.Path.Combine(TestDir, "data", "_DRPatch" & name.Replace("\", IO.Path.DirectorySeparatorChar))))
+        Next
+        FControl.counts = 2
+        Dim download As New frmDownload2()
+        download.Show()
+        Return download
+    End Function
+
     Private Function GameFolder() As String
         Dim game As String = NewFolder()
         Dim source As String = IO.Path.Combine(TestDir, "data", "_DRPatch")
@@ -234,14 +247,7 @@ Public Class LauncherTests
             Reset("AreaID=0", "PatchServer=" & Server)
             FControl.AreaID = 0 ' as the server screen reads it from dragon.ini
             Dim game As String = GameFolder()
-            FControl.Patch_Path = "DRPatch2/1"
-            For Each name As String In {"\Map\town.map", "\Sound\bell.wav"}
-                FControl.errFilename.Add(name)
-                FControl.errMD5code.Add(ListHash(IO.Path.Combine(TestDir, "data", "_DRPatch" & name.Replace("\", IO.Path.DirectorySeparatorChar))))
-            Next
-            FControl.counts = 2
-            Dim download As New frmDownload2()
-            download.Show()
+            Dim download As frmDownload2 = ShowDownloadOfTwoServedFiles()
             Assert.Equal("Server 1 notice", download.lstNotice.Items(0))
 
             Raise(download.btnDownload, "OnClick")
@@ -296,14 +302,7 @@ Public Class LauncherTests
         OnUiThread(Sub()
             Reset("AreaID=2", "PatchServer=" & Server)
             Dim game As String = GameFolder()
-            FControl.Patch_Path = "DRPatch2/1"
-            For Each name As String In {"\Map\town.map", "\Sound\bell.wav"}
-                FControl.errFilename.Add(name)
-                FControl.errMD5code.Add(ListHash(IO.Path.Combine(TestDir, "data", "_DRPatch" & name.Replace("\", IO.Path.DirectorySeparatorChar))))
-            Next
-            FControl.counts = 2
-            Dim download As New frmDownload2()
-            download.Show()
+            Dim download As frmDownload2 = ShowDownloadOfTwoServedFiles()
             Raise(download.btnDownload, "OnClick")
             Assert.True(WaitFor(Function() FControl.counts = 0), "download")
             Dim town As String = IO.Path.Combine(game, "Map", "town.map")
