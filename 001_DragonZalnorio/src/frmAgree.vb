@@ -8,7 +8,7 @@ Public Class frmAgree
         Me.Icon = My.Resources.DragonZalnorio
     End Sub
 
-    Private Sub Form1_Unload(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmAgree_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
         If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub

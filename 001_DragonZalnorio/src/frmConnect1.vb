@@ -1,6 +1,6 @@
 Public Class frmConnect1
 
-    Private Sub Form1_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
+    Private Sub frmConnect1_FormClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
         ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
         If CType(e, FormClosingEventArgs).CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub

@@ -253,7 +253,7 @@ Public Class frmDownload2
 
 
 #Region "Form_Unload"
-    Private Sub Form1_Unload(sender As System.Object, e As System.EventArgs) Handles Me.FormClosing
+    Private Sub frmDownload2_FormClosing(sender As System.Object, e As System.EventArgs) Handles Me.FormClosing
         ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
         If CType(e, FormClosingEventArgs).CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
@@ -375,7 +375,7 @@ Public Class frmDownload2
     End Sub
 
 #Region "Upload"
-    Private Sub btnDownload_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.MouseDown
+    Private Sub btnDownload_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.MouseDown
         Dim PIC As Bitmap
         If counts = 0 Then
             PIC = My.Resources.ST_DN
@@ -416,7 +416,7 @@ Public Class frmDownload2
         End If
     End Sub
     '當檔案在下載時,這區塊的程式會一直重覆執行;直到下載完畢.
-    Private Sub P1(sender As Object, e As System.Net.DownloadProgressChangedEventArgs) Handles fileDownloader.DownloadProgressChanged
+    Private Sub fileDownloader_DownloadProgressChanged(sender As Object, e As System.Net.DownloadProgressChangedEventArgs) Handles fileDownloader.DownloadProgressChanged
         lblStatus1.Text = "下載中 " & e.BytesReceived & " Bytes (" & e.ProgressPercentage & " %)"
         ProgressBar1.Value = e.ProgressPercentage
     End Sub
@@ -452,7 +452,7 @@ Public Class frmDownload2
     Dim drag As Boolean
     Dim mousex As Integer
     Dim mousey As Integer
-    Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseDown
+    Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseDown
         drag = True
         mousex = Windows.Forms.Cursor.Position.X - Me.Left
         mousey = Windows.Forms.Cursor.Position.Y - Me.Top

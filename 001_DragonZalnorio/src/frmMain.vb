@@ -11,7 +11,7 @@ Public Class frmMain
 
         End Try
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheck.Click
+    Private Sub btnCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheck.Click
         lblCheckResult.Text = FControl.md5(txtFilePath.Text)
     End Sub
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -45,13 +45,13 @@ Public Class frmMain
     ''' <summary>
     ''' Closing this form ends the whole application.
     ''' </summary>
-    Private Sub Form1_Unload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
+    Private Sub frmMain_FormClosing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosing
         ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
         If CType(e, FormClosingEventArgs).CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
 
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGen.Click
+    Private Sub btnGen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGen.Click
         Dim Path As String
         Dim DI As IO.DirectoryInfo
         Dim DI2 As IO.DirectoryInfo
@@ -186,7 +186,7 @@ Public Class frmMain
     ''' Each stored name is rehashed under txtGenPath. A mismatch appends the name, the expected
     ''' hash and the actual hash to TextBox2.
     ''' </summary>
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim i = 0
         Dim tstr = ""
 
@@ -227,7 +227,7 @@ Public Class frmMain
     End Sub
 
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         FControl.gameUnLock("D:\Program Files\DragonZalnorio Online\Char")
         FControl.gameUnLock("D:\Program Files\DragonZalnorio Online\Data")
         FControl.gameUnLock("D:\Program Files\DragonZalnorio Online\Effect")

@@ -143,7 +143,7 @@ Public Class frmServer
         Return output
     End Function
 
-    Private Sub Form1_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
+    Private Sub frmServer_FormClosing(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FormClosing
         ' A close made by Application.Exit itself must not call it again: Mono's Exit would recurse.
         If CType(e, FormClosingEventArgs).CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
     End Sub
@@ -152,7 +152,7 @@ Public Class frmServer
     Dim mousex As Integer
     Dim mousey As Integer
 
-    Private Sub picBGimg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picBGimg.MouseDown
+    Private Sub picBGimg_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picBGimg.MouseDown
         drag = True
         mousex = Windows.Forms.Cursor.Position.X - Me.Left
         mousey = Windows.Forms.Cursor.Position.Y - Me.Top
@@ -217,12 +217,12 @@ Public Class frmServer
         End If
     End Sub
 
-    Private Sub btnDownload_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnter.MouseDown
+    Private Sub btnEnter_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnter.MouseDown
         Dim mygraphic As System.Drawing.Bitmap = My.Resources.OK_DN
         btnEnter.Image = mygraphic
     End Sub
 
-    Private Sub btnDownload_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnter.MouseLeave
+    Private Sub btnEnter_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnter.MouseLeave
         Dim mygraphic As System.Drawing.Bitmap = My.Resources.OK_NO2
         btnEnter.Image = mygraphic
     End Sub
