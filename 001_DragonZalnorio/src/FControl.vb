@@ -131,10 +131,10 @@ Public Class FControl
     End Function
 
     Public Shared Function WriteINI(ByVal Section As String, ByVal AppName As String, ByVal lpDefault As String, ByVal FileName As String) As Long
-        Dim lenStr As Long
+        Dim result As Long
         ' The API returns nonzero on success and 0 on failure.
-        lenStr = WritePrivateProfileString(Section, AppName, lpDefault, FileName)
-        WriteINI = lenStr
+        result = WritePrivateProfileString(Section, AppName, lpDefault, FileName)
+        WriteINI = result
     End Function
     ''' <summary>
     ''' Returns the text that was logged, or "" when the level filter drops it. File errors are
@@ -209,8 +209,8 @@ Public Class FControl
     Public Shared Function chkClickAD()
         Try
             Dim DR2Path As String = HomePage_URL
-            Dim CMD5Url As String = DR2Path & "/" & Patch_Path & "/check.php?TYPE=chkClickAD"
-            Dim objSysXML As New CSysXML(CMD5Url)
+            Dim CheckURL As String = DR2Path & "/" & Patch_Path & "/check.php?TYPE=chkClickAD"
+            Dim objSysXML As New CSysXML(CheckURL)
             'Sample File
             '<STATUS num="1" />
             Dim strBlock As String = objSysXML.GetElement("STATUS", "num")
@@ -235,16 +235,16 @@ Public Class FControl
     Public Shared Function chkAdURL()
         Try
             Dim DR2Path As String = HomePage_URL
-            Dim CMD5Url As String = DR2Path & "/" & Patch_Path & "/check.php?TYPE=adSite"
-            Dim objSysXML As New CSysXML(CMD5Url)
-            Dim strBlock As String = objSysXML.GetElement("STATUS", "url")
+            Dim CheckURL As String = DR2Path & "/" & Patch_Path & "/check.php?TYPE=adSite"
+            Dim objSysXML As New CSysXML(CheckURL)
+            Dim strURL As String = objSysXML.GetElement("STATUS", "url")
             Dim strPosX As String = objSysXML.GetElement("STATUS", "posx")
             Dim strPosY As String = objSysXML.GetElement("STATUS", "posy")
 
             ' An empty url leaves AdURL, PosX and PosY unchanged. A non-numeric posx or posy
             ' throws after AdURL is already set, and False is returned.
-            If (strBlock <> "") Then
-                AdURL = strBlock
+            If (strURL <> "") Then
+                AdURL = strURL
                 PosX = strPosX
                 PosY = strPosY
                 Return 1
@@ -269,8 +269,8 @@ Public Class FControl
             Try
 
                 Dim DR2Path As String = HomePage_URL
-                Dim CMD5Url As String = DR2Path & "/" & Patch_Path & "/check.php?TYPE=chkBlockIP"
-                Dim objSysXML As New CSysXML(CMD5Url)
+                Dim CheckURL As String = DR2Path & "/" & Patch_Path & "/check.php?TYPE=chkBlockIP"
+                Dim objSysXML As New CSysXML(CheckURL)
                 'Sample File
                 '<STATUS num="1" />
                 Dim strBlock As String = objSysXML.GetElement("STATUS", "num")
@@ -522,12 +522,12 @@ AccessControlType.Deny))
                  Optional ByRef ErrInfo As String = "") As Boolean
 
         Dim bAns As Boolean = False
-        Dim objReader As StreamWriter
+        Dim objWriter As StreamWriter
         Try
             ' This constructor overwrites an existing file and writes UTF-8.
-            objReader = New StreamWriter(FullPath)
-            objReader.Write(strData)
-            objReader.Close()
+            objWriter = New StreamWriter(FullPath)
+            objWriter.Write(strData)
+            objWriter.Close()
             bAns = True
         Catch Ex As Exception
             ErrInfo = Ex.Message
@@ -618,8 +618,8 @@ AccessControlType.Deny))
 
 
                 ' 加密運算
-                Dim HashName As HashAlgorithm = CryptoConfig.CreateFromName("MD5")
-                keyByt = HashName.ComputeHash(byt)
+                Dim Hasher As HashAlgorithm = CryptoConfig.CreateFromName("MD5")
+                keyByt = Hasher.ComputeHash(byt)
 
                 MD5txt = ""
                 ' 循環處理每個字節

@@ -13,8 +13,8 @@ Public Class frmConnect1
         FControl.WriteLog(80, "1001 - 程式開始執行並初始化")
         Dim i As Integer
 
-        Dim myU As New UserSid
-        FControl.m_MySID = myU.GetUserSid(System.Security.Principal.WindowsIdentity.GetCurrent().Token).Replace("-", "")
+        Dim mySid As New UserSid
+        FControl.m_MySID = mySid.GetUserSid(System.Security.Principal.WindowsIdentity.GetCurrent().Token).Replace("-", "")
 
         Me.Width = 290
         Me.Height = 87
@@ -28,22 +28,22 @@ Public Class frmConnect1
 
         p = Process.GetCurrentProcess
 
-        Dim temp As String = p.MainModule.FileName.ToString
+        Dim launcherPath As String = p.MainModule.FileName.ToString
         i = 0
-        Dim myProcess As Process() = Process.GetProcesses()
+        Dim processes As Process() = Process.GetProcesses()
 
         FControl.WriteLog(90, "1002 - 準備檢查龍族是否運中行")
         '使用foreach進入每個process看是否有全路徑
-        For Each temp4 As Process In myProcess
+        For Each proc As Process In processes
             Try
-                Dim IT As String = temp4.MainModule.FileName.ToString
-                If IT.IndexOf(temp) <> -1 Then
+                Dim procPath As String = proc.MainModule.FileName.ToString
+                If procPath.IndexOf(launcherPath) <> -1 Then
                     DragonZalnorioLauncher = True
                     i = i + 1
                     FControl.WriteLog(90, "1003A - 發現Patcher 執行中")
 
                 End If
-                If IT.IndexOf(CurDir() & "\DragonZalnorio.bin") <> -1 Then
+                If procPath.IndexOf(CurDir() & "\DragonZalnorio.bin") <> -1 Then
                     DragonZalnorioRun = True
                     FControl.WriteLog(90, "1003B - 發現龍族正在執行中")
                 End If
@@ -174,17 +174,17 @@ Public Class frmConnect1
             Dim response As System.Net.HttpWebResponse = DirectCast(req.GetResponse(), System.Net.HttpWebResponse)
             cookieJar.Add(response.Cookies)
             Dim sr As New System.IO.StreamReader(response.GetResponseStream)
-            Dim tmp As String = sr.ReadToEnd()
+            Dim responseText As String = sr.ReadToEnd()
             sr.Close()
 
-            Dim tmp2 As Integer
-            If Not Int32.TryParse(tmp, tmp2) Then
+            Dim hostID As Integer
+            If Not Int32.TryParse(responseText, hostID) Then
                 Return 2
             Else
-                If tmp2 < 0 Or tmp2 > 4 Then
-                    tmp2 = 2
+                If hostID < 0 Or hostID > 4 Then
+                    hostID = 2
                 End If
-                Return tmp2
+                Return hostID
             End If
         Catch ex As Exception
             Return 0
@@ -225,10 +225,10 @@ Public Class frmConnect1
             Dim response As System.Net.HttpWebResponse = DirectCast(req.GetResponse(), System.Net.HttpWebResponse)
             cookieJar.Add(response.Cookies)
             Dim sr As New System.IO.StreamReader(response.GetResponseStream)
-            Dim tmp As String = sr.ReadToEnd()
+            Dim responseText As String = sr.ReadToEnd()
             sr.Close()
-            If tmp.Length >= 7 And tmp.Length <= 15 Then
-                Return tmp
+            If responseText.Length >= 7 And responseText.Length <= 15 Then
+                Return responseText
             Else
                 Return ""
             End If

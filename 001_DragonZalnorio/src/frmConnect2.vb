@@ -389,10 +389,10 @@ Public Class frmConnect2
 
     End Function
 
-    Public Function GetLineAm(ByVal Text As String) As String
+    Public Function GetLineCount(ByVal Text As String) As String
         ' The line count is separators + 1. "a" & vbNewLine & "b" gives 2, and an empty string
         ' gives 1. The Integer is returned as a String.
-        GetLineAm = Split(Text, vbNewLine).Length
+        GetLineCount = Split(Text, vbNewLine).Length
     End Function
 
     Private Function IsInGameFolder(ByVal fileName As String) As Boolean

@@ -53,12 +53,12 @@ Public Class frmDownload2
             Dim sr As New System.IO.StreamReader(myWebResponse.GetResponseStream())
             strHTML = sr.ReadToEnd()
             sr.Close()
-            Dim A As Integer
-            Dim B() As String
-            B = Split(strHTML, vbCrLf)
+            Dim i As Integer
+            Dim lines() As String
+            lines = Split(strHTML, vbCrLf)
 
-            For A = 0 To B.Length - 1
-                lstNotice.Items.Add(B(A))
+            For i = 0 To lines.Length - 1
+                lstNotice.Items.Add(lines(i))
             Next
 
         Catch ex As Exception
@@ -261,10 +261,10 @@ Public Class frmDownload2
 
 #Region "Function"
     Private Sub creSavePath() Handles cobDownloadList.SelectedIndexChanged
-        Dim strTemp As String
-        strTemp = Mid(cobDownloadList.Text, InStrRev(cobDownloadList.Text, "/") + 1)
+        Dim fileName As String
+        fileName = Mid(cobDownloadList.Text, InStrRev(cobDownloadList.Text, "/") + 1)
         If Not SavePath.EndsWith("\"c) Then SavePath = SavePath & "\"c
-        txtSaveName.Text = CurDir() & "\" & strTemp
+        txtSaveName.Text = CurDir() & "\" & fileName
     End Sub
 #End Region
 
@@ -279,11 +279,11 @@ Public Class frmDownload2
         cobFileServer.Visible = False
         If counts = 0 Then
             Dim i As Integer
-            Dim tmp_path As String
-            Dim xtmp_path As String
+            Dim fileMD5 As String
+            Dim homePage As String
             For i = 0 To UpdateCount - 1
-                tmp_path = FControl.MD5(CurDir() & "\" & errFilename(i))
-                If (errMD5code(i) = tmp_path) And (File.Exists(CurDir() & "\" & errFilename(i))) Then
+                fileMD5 = FControl.MD5(CurDir() & "\" & errFilename(i))
+                If (errMD5code(i) = fileMD5) And (File.Exists(CurDir() & "\" & errFilename(i))) Then
                     'Nothing to do!
                 ElseIf errMD5code(i) = "-1" Then
                     'Nothing to do!
@@ -299,9 +299,9 @@ Public Class frmDownload2
             Next
 
 
-            Dim tmp As String
-            tmp = Application.StartupPath & DragonINI_Path
-            Dim tmp_MD5 As String
+            Dim ConfigPath As String
+            ConfigPath = Application.StartupPath & DragonINI_Path
+            Dim isWin8 As String
 
             If UpdMe = 1 Then
                 If File.Exists(CurDir() & "\DragonZalnorio.exe") Then
@@ -310,8 +310,8 @@ Public Class frmDownload2
                     Shell(IO.Path.Combine(CurDir(), "DragonZalnorio.exe"))
                 Else
                     MsgBox(" 系統發生異常, 請手動重新安裝登入器更新檔. " & vbCrLf & "Please download the update pack to insatll.", MsgBoxStyle.OkOnly, "DragonZalnorio Online")
-                    xtmp_path = ReadINI("network", "HomePage", "", tmp)
-                    Process.Start(xtmp_path)
+                    homePage = ReadINI("network", "HomePage", "", ConfigPath)
+                    Process.Start(homePage)
                 End If
 
                 Try
@@ -329,22 +329,22 @@ Public Class frmDownload2
 
             Render = ReadINI("network", "Render", "0", CurDir() & DragonINI_Path)
 
-            WriteINI("network", "ScreenSize", cobScreenSize.SelectedIndex.ToString, tmp)
+            WriteINI("network", "ScreenSize", cobScreenSize.SelectedIndex.ToString, ConfigPath)
             If (chkWindows.Checked = True) Or (SlimEXEC = 1) Then
-                WriteINI("network", "UseWindowMode", "1", tmp)
-                WriteINI("network", "Border", "1", tmp)
-                WriteINI("network", "UseMouseLock", "0", tmp)
+                WriteINI("network", "UseWindowMode", "1", ConfigPath)
+                WriteINI("network", "Border", "1", ConfigPath)
+                WriteINI("network", "UseMouseLock", "0", ConfigPath)
             Else
 
-                tmp_MD5 = ReadINI("network", "isWin8", "0", tmp)
-                If ((GetOSVersion() = "Win8/10" Or tmp_MD5 = "1") And Render = 0) Then
-                    WriteINI("network", "UseWindowMode", "1", tmp)
-                    WriteINI("network", "UseMouseLock", "1", tmp)
-                    WriteINI("network", "Border", "0", tmp)
+                isWin8 = ReadINI("network", "isWin8", "0", ConfigPath)
+                If ((GetOSVersion() = "Win8/10" Or isWin8 = "1") And Render = 0) Then
+                    WriteINI("network", "UseWindowMode", "1", ConfigPath)
+                    WriteINI("network", "UseMouseLock", "1", ConfigPath)
+                    WriteINI("network", "Border", "0", ConfigPath)
                 Else
-                    WriteINI("network", "UseWindowMode", "0", tmp)
-                    WriteINI("network", "UseMouseLock", "0", tmp)
-                    WriteINI("network", "Border", "0", tmp)
+                    WriteINI("network", "UseWindowMode", "0", ConfigPath)
+                    WriteINI("network", "UseMouseLock", "0", ConfigPath)
+                    WriteINI("network", "Border", "0", ConfigPath)
                 End If
             End If
 

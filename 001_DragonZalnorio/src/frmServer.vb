@@ -477,7 +477,7 @@ Public Class frmServer
 
         Dim myCookieContainer As New System.Net.CookieContainer
         Dim myUTF8 As New System.Text.UTF8Encoding
-        Dim myEncoding As Byte() = myUTF8.GetBytes(myPostData)
+        Dim myPostBytes As Byte() = myUTF8.GetBytes(myPostData)
 
         Dim myHttpWebRequest As System.Net.HttpWebRequest = System.Net.WebRequest.Create(myUrl)
 
@@ -489,11 +489,11 @@ Public Class frmServer
         myHttpWebRequest.ContentType = "application/x-www-form-urlencoded"
         myHttpWebRequest.Referer = myUrl
         myHttpWebRequest.UserAgent = "Mozilla/5.0 (Windows; U; Windows NT 6.1; ru; rv:1.9.2.3) Patcher/20100401 Firefox/4.0 (.NET CLR 3.5.30729)"
-        myHttpWebRequest.ContentLength = myEncoding.Length
+        myHttpWebRequest.ContentLength = myPostBytes.Length
 
         Try
             Dim mySendStream As System.IO.Stream = myHttpWebRequest.GetRequestStream()
-            mySendStream.Write(myEncoding, 0, myEncoding.Length)
+            mySendStream.Write(myPostBytes, 0, myPostBytes.Length)
             mySendStream.Close()
 
             Dim myHttpWebResponse As System.Net.HttpWebResponse = myHttpWebRequest.GetResponse()

@@ -23,22 +23,22 @@ Public Class Form1
         'sRegValue = what you want to write to the registry
 
         Try
-            Dim sLMPath As RegistryKey
-            Dim sSMPath As RegistryKey
+            Dim LMKey As RegistryKey
+            Dim SubKey As RegistryKey
 
             ' Opening a LocalMachine key for writing needs administrative rights. Without them the
             ' open fails and control reaches the Catch.
-            sLMPath = Registry.LocalMachine.OpenSubKey(inPath, True)
+            LMKey = Registry.LocalMachine.OpenSubKey(inPath, True)
             ' IIf evaluates both branches, so OpenSubKey(sSegment) runs even when sSegment is
             ' empty. If either open returns Nothing, SetValue throws and the Catch shows the
             ' message instead.
-            sSMPath = IIf(sSegment = "", sLMPath, sLMPath.OpenSubKey(sSegment, True))
+            SubKey = IIf(sSegment = "", LMKey, LMKey.OpenSubKey(sSegment, True))
 
             ' Both Drivers and DirectDraw entries are stored as DWORD, matching the Integer
             ' conversion in chkAccelerator.
-            sSMPath.SetValue(sRegName, sRegValue, RegistryValueKind.DWord)
-            sSMPath.Close()
-            sLMPath.Close()
+            SubKey.SetValue(sRegName, sRegValue, RegistryValueKind.DWord)
+            SubKey.Close()
+            LMKey.Close()
         Catch ex As Exception
             'If an error occurs display it here
             MsgBox("Error Write Registry")
@@ -51,32 +51,32 @@ Public Class Form1
     ''' </summary>
     Private Sub CreateRegistry(ByVal inPath As String)
         Try
-            Dim sLMPath As RegistryKey
+            Dim LMKey As RegistryKey
             Dim TmpKey As RegistryKey
-            sLMPath = Registry.LocalMachine.OpenSubKey(inPath, True)
-            sLMPath.CreateSubKey("Direct3D")
-            TmpKey = sLMPath.OpenSubKey("Direct3D", True)
+            LMKey = Registry.LocalMachine.OpenSubKey(inPath, True)
+            LMKey.CreateSubKey("Direct3D")
+            TmpKey = LMKey.OpenSubKey("Direct3D", True)
             TmpKey.CreateSubKey("Drivers")
 
-            sLMPath.CreateSubKey("DirectDraw")
+            LMKey.CreateSubKey("DirectDraw")
 
-            sLMPath.Close()
+            LMKey.Close()
         Catch ex As Exception
             MsgBox("Error CreateRegistry")
         End Try
     End Sub
 
     Private Sub showAccelerator(ByVal inPath As String)
-        Dim sLMPath As RegistryKey
-        Dim sSMPath As RegistryKey
+        Dim LMKey As RegistryKey
+        Dim SubKey As RegistryKey
         MsgBox(inPath)
 
-        sLMPath = Registry.LocalMachine.OpenSubKey(inPath, False)
+        LMKey = Registry.LocalMachine.OpenSubKey(inPath, False)
 
-        sSMPath = sLMPath.OpenSubKey("Direct3D\Drivers")
-        MsgBox(sSMPath.GetValue("SoftwareOnly", -1))
-        sSMPath = sLMPath.OpenSubKey("DirectDraw")
-        MsgBox(sSMPath.GetValue("EmulationOnly", -1))
+        SubKey = LMKey.OpenSubKey("Direct3D\Drivers")
+        MsgBox(SubKey.GetValue("SoftwareOnly", -1))
+        SubKey = LMKey.OpenSubKey("DirectDraw")
+        MsgBox(SubKey.GetValue("EmulationOnly", -1))
 
     End Sub
 
@@ -88,8 +88,8 @@ Public Class Form1
     Public Function chkAccelerator(ByVal inPath As String)
 
         Try
-            Dim sLMPath As RegistryKey
-            Dim sSMPath As RegistryKey
+            Dim LMKey As RegistryKey
+            Dim SubKey As RegistryKey
             Dim eSoftware As Integer
             Dim eDirect As Integer
 
@@ -99,18 +99,18 @@ Public Class Form1
                 inPath = "SOFTWARE\Microsoft"
             End If
 
-            sLMPath = Registry.LocalMachine.OpenSubKey(inPath, False)
+            LMKey = Registry.LocalMachine.OpenSubKey(inPath, False)
             ' OpenSubKey returns Nothing for a missing key, and the following GetValue then
             ' throws. That exception, or a stored value that cannot convert to Integer, ends in
             ' the Catch and returns -1.
-            sSMPath = sLMPath.OpenSubKey("Direct3D\Drivers")
-            eSoftware = sSMPath.GetValue("SoftwareOnly", -1)
-            sSMPath.Close()
+            SubKey = LMKey.OpenSubKey("Direct3D\Drivers")
+            eSoftware = SubKey.GetValue("SoftwareOnly", -1)
+            SubKey.Close()
 
-            sSMPath = sLMPath.OpenSubKey("DirectDraw")
-            eDirect = sSMPath.GetValue("EmulationOnly", -1)
-            sSMPath.Close()
-            sLMPath.Close()
+            SubKey = LMKey.OpenSubKey("DirectDraw")
+            eDirect = SubKey.GetValue("EmulationOnly", -1)
+            SubKey.Close()
+            LMKey.Close()
 
             ' Returns the shared value when both entries agree, otherwise 1. Worked values:
             ' SoftwareOnly 0 and EmulationOnly 0 give 0; 0 and 1 give 1; both entries missing give
