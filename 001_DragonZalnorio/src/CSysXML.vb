@@ -46,7 +46,7 @@ Public Class CSysXML
         Try
             Dim psn As XmlNode = mXmlDoc.SelectSingleNode("//" & node)
             Dim pse As XmlNode = psn.SelectSingleNode(element)
-            Return pse.InnerText.ToString
+            Return pse.InnerText
         Catch ex As Exception
             ' "$" means the node or element was not found, or the document never loaded.
             Return "$"

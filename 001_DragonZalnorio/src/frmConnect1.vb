@@ -28,7 +28,7 @@ Public Class frmConnect1
 
         p = Process.GetCurrentProcess
 
-        Dim launcherPath As String = p.MainModule.FileName.ToString
+        Dim launcherPath As String = p.MainModule.FileName
         i = 0
         Dim processes As Process() = Process.GetProcesses()
 
@@ -36,14 +36,14 @@ Public Class frmConnect1
         '使用foreach進入每個process看是否有全路徑
         For Each proc As Process In processes
             Try
-                Dim procPath As String = proc.MainModule.FileName.ToString
+                Dim procPath As String = proc.MainModule.FileName
                 If procPath.IndexOf(launcherPath) <> -1 Then
                     DragonZalnorioLauncher = True
                     i = i + 1
                     FControl.WriteLog(90, "1003A - 發現Patcher 執行中")
 
                 End If
-                If procPath.IndexOf(CurDir() & "\DragonZalnorio.bin") <> -1 Then
+                If procPath.IndexOf(CurDir() & FControl.DragonZalnorioBIN) <> -1 Then
                     DragonZalnorioRun = True
                     FControl.WriteLog(90, "1003B - 發現龍族正在執行中")
                 End If

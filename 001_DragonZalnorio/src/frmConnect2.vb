@@ -128,7 +128,6 @@ Public Class frmConnect2
 
         Try
             Dim i As Integer = 0
-            Dim tmp As String = ""
 
             Dim chkStartTime As DateTime = DateTime.Now()
 
@@ -139,7 +138,6 @@ Public Class frmConnect2
 
             While (i < m)
 
-                output = ""
                 output = MD5(CurDir() & "\" & cfilename(i))
 
                 ' A file is up to date only when its hash matches, it exists and its size is not
@@ -222,7 +220,6 @@ Public Class frmConnect2
         Dim output As String
         Try
             Dim i As Integer = 0
-            Dim tmp As String = ""
 
             ' Maximum = m keeps Value = i within range, since i ends at m - 1.
             ProgressBar1.Maximum = m
@@ -234,7 +231,6 @@ Public Class frmConnect2
 
             While (i < m)
 
-                output = ""
                 output = MD5(CurDir() & "\" & cfilename(i))
 
                 If (cMD5code(i) = output) And (System.IO.File.Exists(CurDir() & "\" & cfilename(i))) And (GetFileSize(CurDir() & "\" & cfilename(i)) <> 0) Then
@@ -413,7 +409,6 @@ Public Class frmConnect2
         Dim i As Integer = 0
         ' Up to 11 attempts (i = 0 to 10), each limited to 3000 ms for GetResponse.
         While i <= 10
-            Dim Line As String = ""
             WriteLog(99, "GetMD5Online " & HomePage_URL & "/" & Patch_Path & Path_MD5Online)
             Try
                 ' Create a request using a URL that can receive a post.
@@ -434,16 +429,13 @@ Public Class frmConnect2
 
                 reader.Close()
 
-                Dim mLine As String
-                mLine = responseFromServer
-
                 ' Cleared on every attempt so a retry does not keep entries from a failed parse.
                 cfilename.Clear()
                 cMD5code.Clear()
 
                 ' Every line, including the last, must contain "|". Otherwise IndexOf returns -1,
                 ' Substring throws, and the whole attempt counts as failed.
-                Dim rArr() As String = Split(mLine, vbNewLine)
+                Dim rArr() As String = Split(responseFromServer, vbNewLine)
 
                 Dim tmp As Integer
                 Dim filename As String, MD5code As String
@@ -486,7 +478,6 @@ Public Class frmConnect2
         Dim GetOK As Boolean = False
         Dim i As Integer = 0
         While i <= 10
-            Dim Line As String = ""
             WriteLog(99, "GetMD5Online2 " & HomePage_URL & "/" & Patch_Path & Path_MD5Online2)
             Try
                 ' Create a request using a URL that can receive a post.
@@ -507,14 +498,11 @@ Public Class frmConnect2
 
                 reader.Close()
 
-                Dim mLine As String
-                mLine = responseFromServer
-
                 ' Cleared on every attempt so a retry does not keep entries from a failed parse.
                 sfilename.Clear()
                 sMD5code.Clear()
 
-                Dim rArr() As String = Split(mLine, vbNewLine)
+                Dim rArr() As String = Split(responseFromServer, vbNewLine)
 
                 Dim tmp As Integer
                 Dim filename As String, MD5code As String
@@ -559,9 +547,6 @@ Public Class frmConnect2
         Try
             Dim theChar As Integer
 
-            Dim AllText As String = ""
-            Dim chkStartTime As DateTime = DateTime.Now()
-
             ' Reading a text file.
             Dim rArr() As String = File.ReadAllLines(Path_MD5Table)
 
@@ -576,8 +561,6 @@ Public Class frmConnect2
                 cMD5code.Add(MD5code)
                 m = m + 1
             Next
-
-            Dim chkEndTime As DateTime = DateTime.Now()
 
         Catch ex As Exception
             MsgBox("檢查失敗, 請重新再嘗試。 (2003)")
@@ -600,16 +583,12 @@ Public Class frmConnect2
         ' Disabled first so the lists are fetched once per tick.
         Timer1.Enabled = False
 
-        Dim tmpTime1 As DateTime = DateTime.Now()
-
         If GetMD5Online() = True Then
 
             ' Its result is not checked here. On failure it shows its own error and calls
             ' Application.Exit.
             GetMD5Online2()
 
-
-            Dim tmpTime2 As DateTime = DateTime.Now()
 
             ProgressBar1.Visible = True
             tmrChkFile.Enabled = True

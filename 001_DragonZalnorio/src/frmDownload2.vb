@@ -37,7 +37,6 @@ Public Class frmDownload2
     End Function
 
     Function GetNotice()
-        Dim strUrl As String = ""
         Try
             Dim strHTML As String
             Dim myWebRequest As WebRequest
@@ -243,10 +242,7 @@ Public Class frmDownload2
                 lblStatus2.Text = ""
             End If
 
-            Dim PIC As Bitmap
-
-            PIC = My.Resources.ST_NO
-            btnDownload.Image = PIC
+            btnDownload.Image = My.Resources.ST_NO
         End If
 
     End Sub
@@ -435,18 +431,12 @@ Public Class frmDownload2
 
     Private Sub btnCancel_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancel.MouseDown
 
-        Dim PIC As Bitmap
-
-        PIC = My.Resources.CN_DW
-        btnCancel.Image = PIC
+        btnCancel.Image = My.Resources.CN_DW
     End Sub
 
     Private Sub btnCancel_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.MouseLeave
 
-        Dim PIC As Bitmap
-
-        PIC = My.Resources.CN_NO
-        btnCancel.Image = PIC
+        btnCancel.Image = My.Resources.CN_NO
     End Sub
 
     Dim drag As Boolean
@@ -484,9 +474,6 @@ Public Class frmDownload2
         Else
             If (fileDownloader.IsBusy) Then
             Else
-                Dim tmpDLserver As String
-                tmpDLserver = FTPSite
-
                 Select Case cobFileServer.SelectedIndex
                     Case "0"
                         If isSSL = False Then
@@ -636,10 +623,7 @@ Public Class frmDownload2
                 lblStatus2.Text = ""
             End If
 
-            Dim PIC As Bitmap
-
-            PIC = My.Resources.ST_NO
-            btnDownload.Image = PIC
+            btnDownload.Image = My.Resources.ST_NO
 
             counts = 0
         End If
@@ -648,27 +632,18 @@ Public Class frmDownload2
 #Region "Button"
 
     Private Sub btnHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHome.Click
-        Dim tmp As String = Application.StartupPath & DragonINI_Path
-        Dim tmp_path As String
-        tmp_path = serverRegPage(ServerSelect)
-        Process.Start(tmp_path)
+        Process.Start(serverRegPage(ServerSelect))
     End Sub
 
     Private Sub btnHome_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHome.MouseDown
 
 
-        Dim PIC As Bitmap
-
-        PIC = My.Resources.NI_DN
-        btnHome.Image = PIC
+        btnHome.Image = My.Resources.NI_DN
     End Sub
 
     Private Sub btnHome_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHome.MouseLeave
 
-        Dim PIC As Bitmap
-
-        PIC = My.Resources.NI_NO
-        btnHome.Image = PIC
+        btnHome.Image = My.Resources.NI_NO
     End Sub
 
 #End Region
@@ -677,10 +652,7 @@ Public Class frmDownload2
 
         tmrStartPIC.Enabled = False
 
-        Dim PIC As Bitmap
-
-        PIC = My.Resources.ST_NO
-        btnDownload.Image = PIC
+        btnDownload.Image = My.Resources.ST_NO
     End Sub
 
 

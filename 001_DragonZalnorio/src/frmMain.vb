@@ -105,7 +105,7 @@ Public Class frmMain
                         Dim Count = 0
 
                         For Each fi2 In aryFI
-                            Dim filePath As String = Dir.ToString & "\" & fi2.Name
+                            Dim filePath As String = Dir & "\" & fi2.Name
                             ' Each output line is the path relative to txtGenPath, a "|", then the
                             ' hash, for example "\Object\0\a.spr|<hash>".
                             txtToWrite = txtToWrite & filePath.Replace(txtGenPath.Text, "") & "|" & FControl.md5(filePath) & vbCrLf
@@ -129,7 +129,7 @@ Public Class frmMain
                     aryFI = DI2.GetFiles()
                     Dim count = 0
                     For Each fi In aryFI
-                        Dim filePath As String = Dir.ToString & "\" & fi.Name
+                        Dim filePath As String = Dir & "\" & fi.Name
                         ' This collapses a doubled separator that appears when Dir already ends
                         ' with one.
                         filePath = filePath.Replace("\\", "\")
@@ -161,7 +161,6 @@ Public Class frmMain
     ''' after the first "|" is taken as the hash.
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim tstr = ""
         Dim f As Integer
         Dim tStart As DateTime = DateTime.Now
         Dim filestr() As String = System.IO.File.ReadAllLines(txtGenDBPath.Text)
@@ -188,7 +187,6 @@ Public Class frmMain
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim i = 0
-        Dim tstr = ""
 
         ' The label shows the current index over the last index, so ten entries read up to "( 9 /
         ' 9)".

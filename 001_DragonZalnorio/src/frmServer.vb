@@ -60,7 +60,6 @@ Public Class frmServer
 
             For i As Integer = 1 To server_count
 
-                Dim name_s As [String] = "name" & i
                 servername.Add(FControl.servername(i - 1))
                 serverhost.Add(FControl.serverhost(i - 1))
                 serverftp.Add(FControl.serverftp(i - 1))
@@ -218,13 +217,11 @@ Public Class frmServer
     End Sub
 
     Private Sub btnEnter_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnter.MouseDown
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.OK_DN
-        btnEnter.Image = mygraphic
+        btnEnter.Image = My.Resources.OK_DN
     End Sub
 
     Private Sub btnEnter_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnter.MouseLeave
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.OK_NO2
-        btnEnter.Image = mygraphic
+        btnEnter.Image = My.Resources.OK_NO2
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -232,13 +229,11 @@ Public Class frmServer
     End Sub
 
     Private Sub btnCancel_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.MouseDown
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.CN_DN
-        btnCancel.Image = mygraphic
+        btnCancel.Image = My.Resources.CN_DN
     End Sub
 
     Private Sub btnCancel_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.MouseLeave
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.CN_NO1
-        btnCancel.Image = mygraphic
+        btnCancel.Image = My.Resources.CN_NO1
     End Sub
 
     Private Sub btnHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHome.Click
@@ -246,13 +241,11 @@ Public Class frmServer
     End Sub
 
     Private Sub btnHome_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHome.MouseDown
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.HP_DN
-        btnHome.Image = mygraphic
+        btnHome.Image = My.Resources.HP_DN
     End Sub
 
     Private Sub btnHome_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHome.MouseLeave
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.HP_NO
-        btnHome.Image = mygraphic
+        btnHome.Image = My.Resources.HP_NO
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
@@ -320,13 +313,11 @@ Public Class frmServer
     End Sub
 
     Private Sub btnExit_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.MouseDown
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.select_server_007
-        btnExit.Image = mygraphic
+        btnExit.Image = My.Resources.select_server_007
     End Sub
 
     Private Sub btnExit_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.MouseLeave
-        Dim mygraphic As System.Drawing.Bitmap = My.Resources.select_server_006
-        btnExit.Image = mygraphic
+        btnExit.Image = My.Resources.select_server_006
     End Sub
 
     Private Sub btnExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExit.Click
@@ -395,7 +386,6 @@ Public Class frmServer
                                     lstServer.Items.Clear()
 
                                     For i As Integer = 1 To server_count
-                                        Dim name_s As [String] = "name" & i
                                         serverhost1.Add((FControl.Host01))
                                         serverhost2.Add((FControl.Host02))
                                         serverhost3.Add((FControl.Host03))
