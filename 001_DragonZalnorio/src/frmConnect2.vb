@@ -437,17 +437,17 @@ Public Class frmConnect2
                 ' Substring throws, and the whole attempt counts as failed.
                 Dim rArr() As String = Split(responseFromServer, vbNewLine)
 
-                Dim tmp As Integer
+                Dim sepPos As Integer
                 Dim filename As String, MD5code As String
                 ' m ends equal to the number of parsed lines, which is the count the scan loops
                 ' over.
                 m = 0
                 While m < rArr.Length
-                    tmp = rArr(m).IndexOf("|")
-                    filename = rArr(m).Substring(0, tmp)
-                    ' Takes everything after the first "|". "Map\a.map|abc" gives tmp = 9 and
+                    sepPos = rArr(m).IndexOf("|")
+                    filename = rArr(m).Substring(0, sepPos)
+                    ' Takes everything after the first "|". "Map\a.map|abc" gives sepPos = 9 and
                     ' "abc".
-                    MD5code = rArr(m).Substring(tmp + 1, Len(rArr(m)) - tmp - 1)
+                    MD5code = rArr(m).Substring(sepPos + 1, Len(rArr(m)) - sepPos - 1)
                     cfilename.Add(filename)
                     cMD5code.Add(MD5code)
                     m = m + 1
@@ -504,13 +504,13 @@ Public Class frmConnect2
 
                 Dim rArr() As String = Split(responseFromServer, vbNewLine)
 
-                Dim tmp As Integer
+                Dim sepPos As Integer
                 Dim filename As String, MD5code As String
                 m2 = 0
                 While m2 < rArr.Length
-                    tmp = rArr(m2).IndexOf("|")
-                    filename = rArr(m2).Substring(0, tmp)
-                    MD5code = rArr(m2).Substring(tmp + 1, Len(rArr(m2)) - tmp - 1)
+                    sepPos = rArr(m2).IndexOf("|")
+                    filename = rArr(m2).Substring(0, sepPos)
+                    MD5code = rArr(m2).Substring(sepPos + 1, Len(rArr(m2)) - sepPos - 1)
                     sfilename.Add(filename)
                     sMD5code.Add(MD5code)
                     m2 = m2 + 1
@@ -545,7 +545,7 @@ Public Class frmConnect2
     ''' </summary>
     Public Function GetMD5Table()
         Try
-            Dim theChar As Integer
+            Dim sepPos As Integer
 
             ' Reading a text file.
             Dim rArr() As String = File.ReadAllLines(Path_MD5Table)
@@ -554,9 +554,9 @@ Public Class frmConnect2
             Dim filename As String, MD5code As String
             m = 0
             For Each rLine As String In rArr
-                theChar = rLine.IndexOf("|")
-                filename = rLine.Substring(0, theChar)
-                MD5code = rLine.Substring(theChar + 1, Len(rLine) - theChar - 1)
+                sepPos = rLine.IndexOf("|")
+                filename = rLine.Substring(0, sepPos)
+                MD5code = rLine.Substring(sepPos + 1, Len(rLine) - sepPos - 1)
                 cfilename.Add(filename)
                 cMD5code.Add(MD5code)
                 m = m + 1

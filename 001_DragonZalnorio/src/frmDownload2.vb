@@ -370,7 +370,7 @@ Public Class frmDownload2
 
     End Sub
 
-#Region "Upload"
+#Region "Download progress"
     Private Sub btnDownload_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDownload.MouseDown
         Dim PIC As Bitmap
         If counts = 0 Then

@@ -161,7 +161,7 @@ Public Class frmMain
     ''' after the first "|" is taken as the hash.
     ''' </summary>
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim f As Integer
+        Dim sepPos As Integer
         Dim tStart As DateTime = DateTime.Now
         Dim filestr() As String = System.IO.File.ReadAllLines(txtGenDBPath.Text)
         ' The count and the name and hash lists are reset, so the check reads this list alone.
@@ -169,9 +169,9 @@ Public Class frmMain
         FControl.cfilename.Clear()
         FControl.cMD5code.Clear()
         For Each line As String In filestr
-            f = line.IndexOf("|")
-            Dim file As String = line.Substring(0, f)
-            Dim MD5code As String = line.Substring(f + 1, Len(line) - f - 1)
+            sepPos = line.IndexOf("|")
+            Dim file As String = line.Substring(0, sepPos)
+            Dim MD5code As String = line.Substring(sepPos + 1, Len(line) - sepPos - 1)
             FControl.cfilename.Add(file)
             FControl.cMD5code.Add(MD5code)
             FControl.m = FControl.m + 1
